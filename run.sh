@@ -13,7 +13,7 @@ if [ -n "$need" ]; then
     apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q $need
 fi
 pg_ctlcluster "$(ls /etc/postgresql | sort -n | tail -1)" main start 2>/dev/null || true
-until pg_isready -q -h 127.0.0.1; do sleep 1; done
+for i in $(seq 30); do pg_isready -q -h 127.0.0.1 && break; sleep 1; done
 if ! su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname='orca'\"" | grep -q 1; then
     su postgres -c "psql -qc \"CREATE ROLE orca LOGIN PASSWORD 'orca'\"; createdb -O orca orca"
     PGPASSWORD=orca psql -q -h 127.0.0.1 -U orca -d orca -f stubs/orca_schema.sql
