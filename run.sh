@@ -18,7 +18,7 @@ if ! su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname='orca'\
     su postgres -c "psql -qc \"CREATE ROLE orca LOGIN PASSWORD 'orca'\"; createdb -O orca orca"
     PGPASSWORD=orca psql -q -h 127.0.0.1 -U orca -d orca -f stubs/orca_schema.sql
 fi
-export LANG=ja_JP.UTF-8 MONO_IOMAP=all DOTNET_NOLOGO=1 DOTNET_CLI_TELEMETRY_OPTOUT=1
+export LANG=ja_JP.UTF-8 MONO_IOMAP=all DOTNET_CLI_UI_LANGUAGE=en DOTNET_NOLOGO=1 DOTNET_CLI_TELEMETRY_OPTOUT=1
 if [ "$1" = start ]; then
     dotnet build src -v q -nologo
     if [ -n "$DISPLAY" ]; then mono src/bin/Debug/net48/ORCA_NyuinSeikyu.exe
