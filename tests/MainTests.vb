@@ -82,7 +82,7 @@ Public Class MainTests
             Assert.Equal({"12,345"}, Column(frm, 10).Skip(1))
 
             Search(frm, #12/1/2026#, #12/16/2026#, "入院請求のみ")
-            Assert.Equal({"ヤマダ タロウ", "サトウ ジロウ"}.OrderBy(Function(s) s, StringComparer.Ordinal), Column(frm, 2))
+            Assert.Equal({"サトウ ジロウ", "ヤマダ タロウ"}, Column(frm, 2))
             Search(frm, #12/1/2026#, #12/16/2026#, "退院請求のみ")
             Assert.Equal({"アオキ ハナコ"}, Column(frm, 2))
             Assert.Empty(dlg.Messages)
