@@ -137,7 +137,8 @@ Module basCommon
                 wcUpdate.Encoding = System.Text.Encoding.UTF8
                 For Each objMatch As System.Text.RegularExpressions.Match In _
                     System.Text.RegularExpressions.Regex.Matches(wcUpdate.DownloadString(strUpdateURL), "\d+\.\d+\.\d+(\.\d+)?")
-                    If verNew Is Nothing OrElse New Version(objMatch.Value) > verNew Then verNew = New Version(objMatch.Value)
+                    Dim verPage As New Version(objMatch.Value)
+                    If verNew Is Nothing OrElse verPage > verNew Then verNew = verPage
                 Next
             End Using
             If verNew Is Nothing Then Throw New Exception("バージョンが記載されていません。")

@@ -25,8 +25,9 @@ Module Kernel32
 
         If IO.File.Exists(lpFileName) Then
             For Each strLine As String In IO.File.ReadAllLines(lpFileName, encIni)
-                If Section_Of(strLine) IsNot Nothing Then
-                    strSection = Section_Of(strLine)
+                Dim strHead As String = Section_Of(strLine)
+                If strHead IsNot Nothing Then
+                    strSection = strHead
                 ElseIf String.Compare(strSection, lpAppName, True) = 0 AndAlso Is_Key(strLine, lpKeyName) Then
                     strValue = strLine.Substring(strLine.IndexOf("=") + 1).Trim
                     Exit For
@@ -49,8 +50,9 @@ Module Kernel32
         Try
             If IO.File.Exists(lpFileName) Then lstLine.AddRange(IO.File.ReadAllLines(lpFileName, encIni))
             For intI As Integer = 0 To lstLine.Count - 1
-                If Section_Of(lstLine(intI)) IsNot Nothing Then
-                    strSection = Section_Of(lstLine(intI))
+                Dim strHead As String = Section_Of(lstLine(intI))
+                If strHead IsNot Nothing Then
+                    strSection = strHead
                     If String.Compare(strSection, lpAppName, True) = 0 Then intEnd = intI + 1
                 ElseIf String.Compare(strSection, lpAppName, True) = 0 Then
                     If Is_Key(lstLine(intI), lpKeyName) Then

@@ -68,8 +68,8 @@ Friend Module TestHelpers
                               System.Text.Encoding.GetEncoding("shift_jis"))
     End Sub
 
-    Public Sub Write_Ini_ORCA(Optional ByVal strPassword As String = "orca", Optional ByVal strOption As String = "")
-        Write_Ini("[ORCA]", "IPAddress=127.0.0.1", "Port=5432", "DBName=orca", "User=orca", "Password=" & strPassword, "[Option]", strOption)
+    Public Sub Write_Ini_ORCA(Optional ByVal strPassword As String = "orca")
+        Write_Ini("[ORCA]", "IPAddress=127.0.0.1", "Port=5432", "DBName=orca", "User=orca", "Password=" & strPassword)
     End Sub
 
     ' Shows frmMain as Sub Main does; its load opens the trial check first.
