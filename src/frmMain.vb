@@ -97,8 +97,8 @@ Public Class frmMain
 
             ' tbl_syunou_main.* supplies createkbn, skystymd, skyedymd and the point and money
             ' columns read by name in Set_Data. PostgreSQL folds the unquoted alias HokenName to
-            ' lower case, which is why Set_Data reads "hokenname". With ||, a null in either name
-            ' part makes the whole alias null.
+            ' lower case, which is why Set_Data reads "hokenname". A null name part, such as a
+            ' missing public-expense name, counts as empty so that the other part still shows.
             strSQL1 = "SELECT DISTINCT tbl_ptnum.ptnum, " & _
                 "tbl_ptinf.kananame, " & _
                 "tbl_ptinf.name, " & _
@@ -111,7 +111,7 @@ Public Class frmMain
                 "tbl_syunou_nyuin.syuskj_ryoyohi, " & _
                 "tbl_syunou_nyuin.syuskj_ftn," & _
                 "tbl_syunou_nyuin.ryoyohi_life," & _
-                "tbl_hkncombi.syu_tanseidoname || tbl_hkncombi.koh1_tanseidoname AS HokenName"
+                "COALESCE(tbl_hkncombi.syu_tanseidoname, '') || COALESCE(tbl_hkncombi.koh1_tanseidoname, '') AS HokenName"
             ' The LEFT JOIN keeps main records that have no tbl_syunou_nyuin row, so rmsagaku,
             ' rmsagaku_tax_sai, syuskj_ryoyohi, syuskj_ftn and ryoyohi_life can come back null.
             ' hkncombinum is cast to integer so it can be compared with tbl_hkncombi.hkncombinum.
@@ -149,7 +149,10 @@ Public Class frmMain
                 strSQL3 = strSQL3 & " AND (tbl_syunou_main.createkbn='1' or tbl_syunou_main.createkbn='2') "
             End If
             strSQL4 = " ORDER BY kananame"
+            ' 読込中に検索し直さないよう、終わるまで検索ボタンを止める
+            cmdSearch.Enabled = False
             intRtn = Set_Data(strSQL1 & strSQL2 & strSQL3 & strSQL4)
+            cmdSearch.Enabled = True
 
         Catch ex As Exception
 
@@ -431,7 +434,8 @@ Public Class frmMain
 
                         intI = intI + 1
                         ' This lets the window repaint while rows are being added. Other clicks
-                        ' and menu events are also processed during the loop.
+                        ' and menu events are also processed during the loop; cmdSearch_Click
+                        ' disables the search button until it ends.
                         System.Windows.Forms.Application.DoEvents()
 
                     Loop
@@ -444,9 +448,8 @@ Public Class frmMain
                 NpgsqlDataRdr.Close()
             End If
 
-            intRtn = 0
-
         Catch ex As Exception
+            intRtn = -1
             dgvData.Visible = True
             Cursor.Current = Cursors.Default
             MessageBox.Show(ex.Message, _
